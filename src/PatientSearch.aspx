@@ -1,5 +1,5 @@
 <%@ Page Language="vb" Debug="true" AutoEventWireup="false" EnableEventValidation="false"
-    CodeFile="PatientSearch.aspx.vb" Inherits="FrontDesk_PatientSearch" %>
+    CodeBehind="PatientSearch.aspx.vb" Inherits="FrontDesk_PatientSearch" %>
 
 <!DOCTYPE html>
 <html>

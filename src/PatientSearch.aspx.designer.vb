@@ -1,0 +1,49 @@
+' The fields of the page's controls that the code-behind uses, declared WithEvents so that its
+' Handles clauses work; ASP.NET's page class fills them from the markup.
+Partial Public Class FrontDesk_PatientSearch
+    Protected WithEvents PatientSearch As HtmlGenericControl
+    Protected WithEvents txtPatientID As HtmlInputText
+    Protected WithEvents txtPatientName As HtmlInputText
+    Protected WithEvents txtPhone As HtmlInputText
+    Protected WithEvents cmbSalutation As HtmlSelect
+    Protected WithEvents txtAddress As HtmlInputText
+    Protected WithEvents txtMobile As HtmlInputText
+    Protected WithEvents txtNationalID As HtmlInputText
+    Protected WithEvents txtNationality As HtmlInputText
+    Protected WithEvents txtEmail As HtmlInputText
+    Protected WithEvents txtEmployeeID As HtmlInputText
+    Protected WithEvents cmbOrganization As HtmlSelect
+    Protected WithEvents cmbRegion As HtmlSelect
+    Protected WithEvents cmbReligion As HtmlSelect
+    Protected WithEvents cmbOccupation As HtmlSelect
+    Protected WithEvents btnPatientSearch As Button
+    Protected WithEvents btnClear As HtmlInputButton
+    Protected WithEvents SearchListDiv As HtmlGenericControl
+    Protected WithEvents grdPatients As GridView
+    Protected WithEvents ptId As HtmlInputCheckBox
+    Protected WithEvents ptName As HtmlInputCheckBox
+    Protected WithEvents ptGender As HtmlInputCheckBox
+    Protected WithEvents ptDbo As HtmlInputCheckBox
+    Protected WithEvents ptAdd As HtmlInputCheckBox
+    Protected WithEvents ptPh As HtmlInputCheckBox
+    Protected WithEvents ptMob As HtmlInputCheckBox
+    Protected WithEvents ptEmail As HtmlInputCheckBox
+    Protected WithEvents ptEid As HtmlInputCheckBox
+    Protected WithEvents ptBg As HtmlInputCheckBox
+    Protected WithEvents ptOcu As HtmlInputCheckBox
+    Protected WithEvents ptRelg As HtmlInputCheckBox
+    Protected WithEvents ptReg As HtmlInputCheckBox
+    Protected WithEvents ptLasdoc As HtmlInputCheckBox
+    Protected WithEvents ptLocAdd As HtmlInputCheckBox
+    Protected WithEvents ptNat As HtmlInputCheckBox
+    Protected WithEvents ptnaid As HtmlInputCheckBox
+    Protected WithEvents ptOrg As HtmlInputCheckBox
+    Protected WithEvents chkGuardian As HtmlInputCheckBox
+    Protected WithEvents btndivok As HtmlGenericControl
+    Protected WithEvents btnOK As HtmlButton
+    Protected WithEvents divdemmy As HtmlGenericControl
+    Protected WithEvents btnViewColumn As HtmlInputButton
+    Protected WithEvents btnExportExcel As HtmlInputButton
+    Protected WithEvents imgViewSearch As HtmlInputButton
+    Protected WithEvents grddummypsearch As GridView
+End Class
