@@ -37,7 +37,7 @@ CREATE TABLE VISIT (
     VS_DOCTOR TEXT NOT NULL
 );
 
-INSERT INTO SALUTATION VALUES (1, 'Mr'), (2, 'Mrs'), (3, 'Ms'), (4, 'Dr.'), (5, 'Baby');
+INSERT INTO SALUTATION VALUES (1, 'Mr'), (2, 'Mrs'), (3, 'Ms'), (4, 'Dr.'), (5, 'Miss');
 INSERT INTO ORGANISATION VALUES (1, 'Harbour Oil Company'), (2, 'Ministry of Health'), (3, 'Coastal Bank');
 INSERT INTO REGION VALUES (1, 'Capital'), (2, 'North Coast'), (3, 'Interior');
 INSERT INTO RELIGION VALUES (1, 'Islam'), (2, 'Christianity'), (3, 'Hinduism');
