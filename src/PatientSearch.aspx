@@ -190,7 +190,7 @@
                             <asp:TemplateField HeaderText="Address" HeaderStyle-HorizontalAlign="Left" ItemStyle-HorizontalAlign="Left"
                                 ItemStyle-CssClass="PInfoTd">
                                 <ItemTemplate>
-                                    <label><%# Server.HtmlEncode(Convert.ToString(Eval("PtAddress").ToString().Trim().TrimEnd(",")))%></label>
+                                    <label><%# Server.HtmlEncode(Eval("PtAddress").ToString().Trim().TrimEnd(","))%></label>
                                     </ItemTemplate>
                             </asp:TemplateField>
                             <asp:BoundField DataField="PTC_LOPHONE" HeaderText="Phone"
@@ -206,7 +206,7 @@
                             <asp:TemplateField HeaderText="Local Address" HeaderStyle-HorizontalAlign="Left" ItemStyle-HorizontalAlign="Left"
                                 ItemStyle-CssClass="PInfoTd">
                                 <ItemTemplate>
-                                    <label><%# Server.HtmlEncode(Convert.ToString(Eval("PtLocalAddress").ToString().Trim().TrimEnd(",")))%></label>
+                                    <label><%# Server.HtmlEncode(Eval("PtLocalAddress").ToString().Trim().TrimEnd(","))%></label>
                                     </ItemTemplate>
                             </asp:TemplateField>
                             <asp:BoundField DataField="EmployeeID" HeaderText="EmployeeID"
@@ -347,7 +347,7 @@
                 ItemStyle-CssClass="PInfoTd">
                 <ItemTemplate>
                     <label>
-                        <%# Server.HtmlEncode(Convert.ToString(Eval("PtAddress").ToString().Trim().TrimEnd(",")))%></label>
+                        <%# Server.HtmlEncode(Eval("PtAddress").ToString().Trim().TrimEnd(","))%></label>
                 </ItemTemplate>
             </asp:TemplateField>
             <asp:BoundField DataField="PTC_LOPHONE" HeaderText="Phone"
@@ -364,7 +364,7 @@
                 ItemStyle-CssClass="PInfoTd">
                 <ItemTemplate>
                     <label>
-                        <%# Server.HtmlEncode(Convert.ToString(Eval("PtLocalAddress").ToString().Trim().TrimEnd(",")))%></label>
+                        <%# Server.HtmlEncode(Eval("PtLocalAddress").ToString().Trim().TrimEnd(","))%></label>
                 </ItemTemplate>
             </asp:TemplateField>
             <asp:BoundField DataField="EmployeeID" HeaderText="EmployeeID"
